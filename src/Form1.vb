@@ -12,9 +12,14 @@ Partial Public Class Form1
     ''' </summary>
     Private sense_time As Integer
 
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' 720x480, the Preview window's design size; selecting it sizes and starts Video_Dev.
+        VMode_size_Combo.SelectedIndex = 2
+    End Sub
+
 #Region " Take photos and save as BMP"
     Dim formatted_capname As Object
-    Private Sub FrameCap_button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FrameCap_button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FrameCap_button.Click
         ' The label text doubles as the "path chosen" flag; it stops being "none" only after the
         ' save dialog returns OK.
         If Cap_label.Text = "none" Then
@@ -68,7 +73,7 @@ Partial Public Class Form1
     End Sub
 
 #End Region
-    Private Sub Cap_Path_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Cap_Path_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cap_Path_Button.Click
         SaveFileDialog1.RestoreDirectory = True
         Dim currLocation As String = System.IO.Directory.GetCurrentDirectory()
         SaveFileDialog1.InitialDirectory = currLocation
@@ -81,7 +86,7 @@ Partial Public Class Form1
 
     End Sub
     Dim video_secs As Object
-    Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
         video_secs = video_secs + 1
 
         ' Seconds below 10 get a leading zero, so 125 ticks show "2:05".
@@ -118,7 +123,7 @@ Partial Public Class Form1
         SenseUp_lbl.Text = "Sense Up"
         Timer3.Stop()
     End Sub
-    Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer3_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer3.Tick
         ' The unlock happens on the tick after the label shows 0:00.
         If sense_time = 0 Then
             Safety_Unlock()
@@ -134,7 +139,7 @@ Partial Public Class Form1
 
     Private BitHeight As Integer
     Private BitWidth As Integer
-    Private Sub VMode_size_Combo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub VMode_size_Combo_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VMode_size_Combo.SelectedIndexChanged
         ' The size is set before the device restarts, so the new capture uses it.
         Vmode_Size()
         Me.Video_Dev.Stop()
@@ -173,7 +178,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub Histogram_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Histogram_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Histogram_Check.CheckedChanged
         If Histogram_Check.Checked = True Then
             ' The histogram is reconnected every time the box is ticked. Unticking only hides the
             ' window.
