@@ -192,6 +192,18 @@ Partial Public Class Form1
 
     End Sub
 
+    Private Sub previewcheck_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles previewcheck.CheckedChanged
+        If previewcheck.Checked = True Then
+            Preview.DsImageDisplay1.InputPin.Connect(ChangeRate1.OutputPin)
+            Preview.Show()
+
+        Else
+            Preview.Hide()
+
+        End If
+
+    End Sub
+
     Friend WithEvents SenseUp_lbl As System.Windows.Forms.Label
     Friend WithEvents Read_Button As System.Windows.Forms.Button
     Friend WithEvents Write_Button As System.Windows.Forms.Button

@@ -113,4 +113,31 @@ Namespace Mitov.VideoLab
         End Sub
     End Class
 
+    ''' <summary>Counts the brightness (0 to 255) of each frame's pixels and draws the counts as bars.</summary>
+    Public Class Histogram
+        Inherits FrameControl
+        Private counts(255) As Integer
+
+        Protected Overrides Sub Keep(ByVal frame As Bitmap)
+            Dim data As BitmapData = frame.LockBits(New Rectangle(Point.Empty, frame.Size), ImageLockMode.ReadOnly, PixelFormat.Format24bppRgb)
+            Dim bytes(data.Stride * data.Height - 1) As Byte
+            Marshal.Copy(data.Scan0, bytes, 0, bytes.Length)
+            frame.UnlockBits(data)
+            Array.Clear(counts, 0, counts.Length)
+            For y As Integer = 0 To data.Height - 1
+                For i As Integer = y * data.Stride To y * data.Stride + data.Width * 3 - 1 Step 3
+                    counts((bytes(i) * 114 + bytes(i + 1) * 587 + bytes(i + 2) * 299) \ 1000) += 1
+                Next
+            Next
+        End Sub
+
+        Protected Overrides Sub Draw(ByVal g As Graphics)
+            Dim most As Integer = Math.Max(1, counts.Max())
+            For level As Integer = 0 To 255
+                Dim bar As Integer = CInt(CLng(counts(level)) * ClientSize.Height \ most)
+                g.FillRectangle(Brushes.Black, level * ClientSize.Width \ 256, ClientSize.Height - bar, Math.Max(1, ClientSize.Width \ 256), bar)
+            Next
+        End Sub
+    End Class
+
 End Namespace

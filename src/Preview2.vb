@@ -1,0 +1,3 @@
+Public Class Preview2
+
+End Class
