@@ -24,7 +24,7 @@ Partial Class Form1
         Me.ChangeRate1 = New Mitov.VideoLab.ChangeRate
         Me.GenericFilter1 = New Mitov.VideoLab.GenericFilter
         Me.Video_Dev.OutputPin.Connect(Me.ChangeRate1.InputPin)
-        Me.Timer2 = New Timer(Me.components) With {.Interval = 1000}
+        Me.Timer2 = New Timer(Me.components) With {.Interval = 1000, .Enabled = True}
         Me.Timer3 = New Timer(Me.components) With {.Interval = 1000}
         Me.SaveFileDialog1 = New SaveFileDialog
         Me.Panel = New FlowLayoutPanel With {.Name = "Panel", .Dock = DockStyle.Fill}

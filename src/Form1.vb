@@ -98,6 +98,32 @@ Partial Public Class Form1
 
     End Sub
 
+    Private Sub Integration_Start_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Integration_Start.Click
+        sense_time = Integration_Time.Value
+        Me.Integration_Time.Enabled = False
+        Me.Integration_Start.Enabled = False
+        Me.Gamma_Combo.Enabled = False
+        Me.APC_grp.Enabled = False
+        Me.WB_grp.Enabled = False
+        Me.Freeze_grp.Enabled = False
+        Me.Read_Button.Enabled = False
+        Me.Write_Button.Enabled = False
+        Me.DeepSky_button.Enabled = False
+        Me.Planetary_Button.Enabled = False
+        Me.Moon_Button.Enabled = False
+        Me.Solar_Button.Enabled = False
+        Me.UserDef_Button.Enabled = False
+        Me.Load_button.Enabled = False
+        Me.Save_button.Enabled = False
+        Me.Text_grp.Enabled = False
+        Me.Reset_button.Enabled = False
+
+        Timer3.Start()
+    End Sub
+    Private Sub Integration_Unlock()
+        Me.Integration_Time.Enabled = True
+    End Sub
+
     ''' <summary>
     ''' This stops Timer3, so the unlock runs once per countdown.
     ''' </summary>
