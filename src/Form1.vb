@@ -37,7 +37,13 @@ Partial Public Class Form1
     Private abitmap As System.Drawing.Bitmap
     Private d As Object
     Private photo_path As Object
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Long)
+    Public Sub Sleep(ByVal dwMilliseconds As Long)
+        Thread.Sleep(CInt(dwMilliseconds))
+    End Sub
+    Private Sub GenericFilter1_ProcessData(ByVal sender As Object, ByVal frame As Bitmap) Handles GenericFilter1.ProcessData
+        ' The frame comes on the camera's thread and is gone after the call: keep a copy.
+        abitmap = New Bitmap(frame)
+    End Sub
     Private Sub Cap()
 
         ' With no format ticked there would be nothing to save.
