@@ -51,6 +51,7 @@ Partial Public Class Form1
             MsgBox("You must select at least one image format", MsgBoxStyle.OkOnly, "Error")
             Exit Sub
         End If
+        Dim scaledBitmap As System.Drawing.Bitmap = Nothing
         Try
             ' The filter is connected only for the length of a capture and disconnected after the
             ' saves.
@@ -58,9 +59,8 @@ Partial Public Class Form1
             ' This half-second pause runs on the UI thread, so the form does not respond until it
             ' ends.
             Sleep(500)
-            ' If any step throws, the remaining saves, the disconnect and the dispose are all
-            ' skipped without a message.
-            Dim scaledBitmap As System.Drawing.Bitmap = New Bitmap(CType(abitmap, Image), BitWidth, BitHeight)
+            ' If any step throws, the remaining saves are skipped and the error is shown.
+            scaledBitmap = New Bitmap(CType(abitmap, Image), BitWidth, BitHeight)
             If BMP_Check.Checked = True Then
                 scaledBitmap.Save(formatted_capname + ".bmp", System.Drawing.Imaging.ImageFormat.Bmp)
             End If
@@ -70,10 +70,11 @@ Partial Public Class Form1
             If TIFF_Check.Checked = True Then
                 scaledBitmap.Save(formatted_capname + ".tiff", System.Drawing.Imaging.ImageFormat.Tiff)
             End If
-            GenericFilter1.InputPin.Disconnect()
-            scaledBitmap.Dispose()
         Catch ex As Exception
-
+            MsgBox("Saving the image failed: " + ex.Message, MsgBoxStyle.OkOnly, "Error")
+        Finally
+            GenericFilter1.InputPin.Disconnect()
+            If scaledBitmap IsNot Nothing Then scaledBitmap.Dispose()
         End Try
 
     End Sub

@@ -5,10 +5,14 @@ Public Class CaptureTests
     Public Sub ChoosePath()
         folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(folder)
-        ' As the save dialog does on OK.
+        ChooseName(Path.Combine(folder, "shot"))
+    End Sub
+
+    ''' <summary>As the save dialog does on OK.</summary>
+    Private Sub ChooseName(ByVal name As String)
         App.OnUi(Sub()
-                     GetType(Forms1.Form1).GetField("photo_path", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(App.MainForm, Path.Combine(folder, "shot"))
-                     App.MainForm.Cap_label.Text = Path.Combine(folder, "shot")
+                     GetType(Forms1.Form1).GetField("photo_path", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(App.MainForm, name)
+                     App.MainForm.Cap_label.Text = name
                  End Sub)
     End Sub
 
@@ -54,5 +58,21 @@ Public Class CaptureTests
                 Assert.That(frame.Size, [Is].EqualTo(New Size(mode(1), mode(2))), "mode " & mode(0))
             End Using
         Next
+    End Sub
+
+    <Test>
+    Public Sub ASaveThatFailsIsReported()
+        ' No file can be written into a folder that does not exist.
+        ChooseName(Path.Combine(folder, "missing", "shot"))
+        App.OnUi(Sub() App.MainForm.BMP_Check.Checked = True)
+        App.MainForm.BeginInvoke(New Action(Sub() App.MainForm.FrameCap_button.PerformClick()))
+        Dim message As Form = Nothing
+        For wait As Integer = 1 To 50
+            Thread.Sleep(100)
+            message = App.OnUi(Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(shown) shown.Text = "Error"))
+            If message IsNot Nothing Then Exit For
+        Next
+        Assert.That(message, [Is].Not.Null, "no error message after a failed save")
+        App.OnUi(Sub() message.Close())
     End Sub
 End Class
