@@ -60,7 +60,7 @@ Partial Public Class Form1
             ' ends.
             Sleep(500)
             ' If any step throws, the remaining saves are skipped and the error is shown.
-            scaledBitmap = New Bitmap(CType(abitmap, Image), BitWidth, BitHeight)
+            scaledBitmap = New Bitmap(abitmap, BitWidth, BitHeight)
             If BMP_Check.Checked = True Then
                 scaledBitmap.Save(formatted_capname + ".bmp", System.Drawing.Imaging.ImageFormat.Bmp)
             End If
@@ -97,10 +97,10 @@ Partial Public Class Form1
         video_secs = video_secs + 1
 
         ' Seconds below 10 get a leading zero, so 125 ticks show "2:05".
-        If CStr(video_secs Mod 60) < 10 Then
-            Capture_label.Text = "CAPTURING " + CStr((video_secs \ 60)) + ":0" + CStr((video_secs Mod 60))
+        If video_secs Mod 60 < 10 Then
+            Capture_label.Text = "CAPTURING " + CStr(video_secs \ 60) + ":0" + CStr(video_secs Mod 60)
         Else
-            Capture_label.Text = "CAPTURING " + CStr((video_secs \ 60)) + ":" + CStr((video_secs Mod 60))
+            Capture_label.Text = "CAPTURING " + CStr(video_secs \ 60) + ":" + CStr(video_secs Mod 60)
         End If
 
     End Sub
@@ -162,10 +162,10 @@ Partial Public Class Form1
             Safety_Unlock()
         Else
             sense_time = sense_time - 1
-            If CStr(sense_time Mod 60) < 10 Then
-                SenseUp_lbl.Text = CStr((sense_time \ 60)) + ":0" + CStr((sense_time Mod 60))
+            If sense_time Mod 60 < 10 Then
+                SenseUp_lbl.Text = CStr(sense_time \ 60) + ":0" + CStr(sense_time Mod 60)
             Else
-                SenseUp_lbl.Text = CStr((sense_time \ 60)) + ":" + CStr((sense_time Mod 60))
+                SenseUp_lbl.Text = CStr(sense_time \ 60) + ":" + CStr(sense_time Mod 60)
             End If
         End If
     End Sub
